@@ -26,6 +26,15 @@ Public Class CO2StopSelect
 
     End Sub
 
+    Protected Overrides Sub OnClick()
+        OnCreate(My.ArcMap.Application)
+        ' The next change of the map's selection opens the export form.
+        SelectionChanged = New IActiveViewEvents_SelectionChangedEventHandler(AddressOf OnSelectionChanged)
+        AddHandler CType(My.ArcMap.Document.FocusMap, IActiveViewEvents_Event).SelectionChanged, SelectionChanged
+        Dim newStorageTypeForm As New Storage_TypeForm
+        newStorageTypeForm.Show()
+    End Sub
+
     Public Sub OnSelectionChanged()
         Dim pMxd As IMxDocument
 
@@ -33,6 +42,7 @@ Public Class CO2StopSelect
         ' once.
         If FormOpened = False Then
             Dim newFrmExport As New frmExport
+            newFrmExport.SelectionChanged = SelectionChanged
             newFrmExport.Show()
             FormOpened = True
         End If

@@ -3,11 +3,14 @@ Public Class Storage_TypeForm
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' The buttons share one group box, so at most one is checked, and none starts checked.
         If rdFormations.Checked = True Then
-            Exit Sub
+            Dim newFrmFormations As New frmFormations
+            newFrmFormations.Show()
         ElseIf rdStorageUnits.Checked = True Then
-            Exit Sub
+            Dim newFrmStorage As New frmStorage
+            newFrmStorage.Show()
         ElseIf rdDaughterUnits.Checked = True Then
-            Exit Sub
+            Dim newFrmDaughter As New frmDaughter
+            newFrmDaughter.Show()
         Else
             ' The form stays open for another try.
             MsgBox("You have not made a selection please try again")

@@ -52,7 +52,8 @@ Public NotInheritable Class Desktop
     End Sub
 
     Public Shared Function OpenForms(Of T As Form)() As List(Of T)
-        Return Application.OpenForms.OfType(Of T)().ToList()
+        ' Under Mono a form that closes itself in its Load stays listed, disposed.
+        Return Application.OpenForms.OfType(Of T)().Where(Function(f) Not f.IsDisposed).ToList()
     End Function
 
     Private Sub CloseMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
