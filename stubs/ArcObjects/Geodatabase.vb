@@ -101,7 +101,7 @@ Namespace ESRI.ArcGIS.Geodatabase
     End Class
 
     Public Class WorkspaceName
-        Implements IWorkspaceName, IName
+        Implements IWorkspaceName
 
         Public Property PathName As String Implements IWorkspaceName.PathName
         Public Property WorkspaceFactoryProgID As String Implements IWorkspaceName.WorkspaceFactoryProgID
