@@ -67,7 +67,7 @@ Namespace ESRI.ArcGIS.Carto
     Public Class FeatureLayer
         Implements IFeatureLayer, IFeatureSelection
 
-        Private m_selection As SelectionSet
+        Private ReadOnly m_selection As SelectionSet
 
         Public Sub New(ByVal name As String, ByVal featureClass As IFeatureClass)
             Me.Name = name
@@ -101,7 +101,7 @@ Namespace ESRI.ArcGIS.Carto
     Public Class StandaloneTable
         Implements IStandaloneTable, IDisplayTable, ITableSelection
 
-        Private m_selection As SelectionSet
+        Private ReadOnly m_selection As SelectionSet
 
         Public Sub New(ByVal name As String, ByVal table As ITable)
             Me.Name = name
