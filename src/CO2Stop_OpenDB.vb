@@ -20,10 +20,9 @@ Public Class CO2Stop_OpenDB
 
 
             Dim AccessDBPath As String = ""
-            ' The path comes from the process working directory, not the add-in or map
-            ' document folder. If the file is absent there, Start throws and the catch shows
-            ' the error.
-            Dim database As String = System.IO.Directory.GetCurrentDirectory
+            ' The path comes from the add-in's folder, where the database is installed beside
+            ' the DLL. If the file is absent there, Start throws and the catch shows the error.
+            Dim database As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
             AccessDBPath = String.Concat(database, "\CO2Stop_DataInterrogationSystem.mdb")
             MsgBox(AccessDBPath)
             ' Disposing the Process object releases only its handle, and the started program

@@ -8,18 +8,20 @@ Public Class Copyright
     End Sub
 
     Protected Overrides Sub OnClick()
-        Dim wordApp As Word.Application
+        Dim wordApp As Word.Application = Nothing
         Dim wordDoc As Word.Document
         Try
             wordApp = New Word.ApplicationClass()
             wordDoc = New Word.DocumentClass()
-            ' The path comes from the current working directory. A missing file raises an
+            ' The document is installed beside the add-in's DLL. A missing file raises an
             ' exception that the message box shows.
-            wordDoc = wordApp.Documents.Open(CurDir() & "\Copyright_Final.docx")
+            wordDoc = wordApp.Documents.Open(System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\Copyright_Final.docx")
             wordApp.WindowState = Word.WdWindowState.wdWindowStateNormal
             ' Word started through automation is hidden until this is set.
             wordApp.Visible = True
         Catch ex As Exception
+            ' Word was never made visible, so it is quit rather than left running hidden.
+            If Not wordApp Is Nothing Then wordApp.Quit()
             MsgBox(ex.ToString)
         End Try
     End Sub

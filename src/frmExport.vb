@@ -157,7 +157,7 @@ Public Class frmExport
                 ' as O''Neil.
                 qFilter.WhereClause = ("TRAP_ID = '" & Replace(ids, "'", "''") & "'")
 
-                ' A new selection replaces the previous one, so the row read below belongs to this
+                ' A new selection replaces the previous one, so the rows read below belong to this
                 ' ID only.
                 tsel.SelectRows(qFilter, esriSelectionResultEnum.esriSelectionResultNew, False)
 
@@ -165,20 +165,24 @@ Public Class frmExport
 
                 Dim xRow As IRow = ICur.NextRow
 
-                Dim tInt As Integer = xRow.Fields.FindField("ASSESS_UNIT_TYPE")
+                ' An ID may have an aquifer row and a hydrocarbon row, or no row yet.
+                Do While Not xRow Is Nothing
+                    Dim tInt As Integer = xRow.Fields.FindField("ASSESS_UNIT_TYPE")
 
-                assesstype = xRow.Value(tInt)
-                If assesstype = "Aquifer Daughter Unit" Then
-                    bAquifer = True
-                    ' Once both daughter types are found, the remaining features cannot enable
-                    ' anything more.
-                    If bAquifer = True And bHydrocarbon = True Then Exit While
-                End If
-                If assesstype = "Hydrocarbon Daughter Unit" Then
-                    bHydrocarbon = True
-                    If bAquifer = True And bHydrocarbon = True Then Exit While
+                    assesstype = xRow.Value(tInt)
+                    If assesstype = "Aquifer Daughter Unit" Then
+                        bAquifer = True
+                        ' Once both daughter types are found, the remaining features cannot enable
+                        ' anything more.
+                        If bAquifer = True And bHydrocarbon = True Then Exit While
+                    End If
+                    If assesstype = "Hydrocarbon Daughter Unit" Then
+                        bHydrocarbon = True
+                        If bAquifer = True And bHydrocarbon = True Then Exit While
 
-                End If
+                    End If
+                    xRow = ICur.NextRow
+                Loop
                 fFeat = fCursor.NextFeature
             End While
 

@@ -26,6 +26,7 @@ Public Class frmFormations
                 Exit For
             End If
         Next i
+        If pFormationTable Is Nothing Then Exit Sub
 
         'Populate the combo box with countries 
         Dim pFields2 As IFields2 = Nothing
@@ -99,8 +100,8 @@ Public Class frmFormations
         ' not sorted, so items keep the order the cursor returns.
         Do While Not pRow Is Nothing
             FormName = pRow.Value(fldIndexFN)
-            GeogArea = pRow.Value(fldIndexGA)
-            GeolBasin = pRow.Value(fldIndexGB)
+            GeogArea = pRow.Value(fldIndexGA).ToString()
+            GeolBasin = pRow.Value(fldIndexGB).ToString()
             If cmboFormationName.Items.Contains(FormName) = False Then
                 cmboFormationName.Items.Add(FormName)
             End If
@@ -132,6 +133,8 @@ Public Class frmFormations
 
         Dim pQFilter As IQueryFilter = New QueryFilterClass
         pQFilter.WhereClause = "COUNTRY = '" & Replace(Country, "'", "''") & "' AND GEOGRAPHIC_AREA = '" & Replace(GeogArea, "'", "''") & "'"
+        ' A cleared area, as Clear Formation Filters leaves it, lists all of the country's formations.
+        If GeogArea = "" Then pQFilter.WhereClause = "COUNTRY = '" & Replace(Country, "'", "''") & "'"
         Dim cursor As ICursor = pFormationTable.Search(pQFilter, True)
 
         Dim pRow As IRow = cursor.NextRow
@@ -163,6 +166,7 @@ Public Class frmFormations
 
         Dim pQFilter As IQueryFilter = New QueryFilterClass
         pQFilter.WhereClause = "COUNTRY = '" & Replace(Country, "'", "''") & "' AND GEOLOGICAL_BASIN = '" & Replace(GeolBasin, "'", "''") & "'"
+        If GeolBasin = "" Then pQFilter.WhereClause = "COUNTRY = '" & Replace(Country, "'", "''") & "'"
         Dim cursor As ICursor = pFormationTable.Search(pQFilter, True)
 
         Dim pRow As IRow = cursor.NextRow
@@ -244,7 +248,7 @@ Public Class frmFormations
             pFeatSel.Clear()
         End If
 
-        Do While Not pRow Is Nothing
+        Do While Not pRow Is Nothing And Not pFeatSel Is Nothing
             Dim pFormName As String = pRow.Value(fldIndex)
             pQFilter1.WhereClause = "ID = '" & Replace(pFormName, "'", "''") & "'"
             ' The first match replaces the selection and later matches add to it, so the result is

@@ -21,11 +21,20 @@ Public NotInheritable Class Desktop
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly m_closer As New Timer With {.Interval = 50}
 
-    Public Sub New()
-        App.OpenMap(Sample)
+    ''' <summary>With a change, the map is a copy of the sample that the change edits in its folder.</summary>
+    Public Sub New(Optional ByVal change As Action(Of String) = Nothing)
+        Directory.CreateDirectory(Folder)
+        Dim mapFolder As String = Sample
+        If change IsNot Nothing Then
+            mapFolder = Directory.CreateDirectory(Path.Combine(Folder, "map")).FullName
+            For Each file As String In Directory.GetFiles(Sample)
+                IO.File.Copy(file, Path.Combine(mapFolder, Path.GetFileName(file)))
+            Next
+            change(mapFolder)
+        End If
+        App.OpenMap(mapFolder)
         Map = CType(CType(App.Document, IMxDocument).FocusMap, Map)
         If AddInStartupObject.GetThis() Is Nothing Then Call New AddInStartupObject().Load(App)
-        Directory.CreateDirectory(Folder)
         Directory.SetCurrentDirectory(Folder)
         AddHandler m_closer.Tick, AddressOf CloseMessageBoxes
         m_closer.Start()

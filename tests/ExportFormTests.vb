@@ -23,6 +23,20 @@ Public Class ExportFormTests
     End Sub
 
     <Fact>
+    Public Sub Load_ReadsEveryTrapRowOfEachSelectedDaughterUnit()
+        ' D6 has no row in Hydrocarbon_Traps; D5 has a hydrocarbon row, then an aquifer row.
+        Using d As New Desktop(Sub(map) File.AppendAllText(Path.Combine(map, "DaughterUnits_March13.csv"), "D6,Unassessed Dome" & vbLf))
+            d.SelectFeatures("DaughterUnits", "D6")
+            d.SelectFeatures("DaughterUnits", "D5")
+            Dim form As New frmExport
+            form.Show()
+
+            Assert.True(form.chkAquifDaughterUnits.Enabled)
+            Assert.True(form.chkHCDaughterUnits.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Load_WithNoValidSelection_ShowsItsMessageClosesAndClearsTheSelection()
         Using d As New Desktop
             Dim table As ITable = CType(New TextFileWorkspaceFactoryClass().OpenFromFile(Desktop.Sample, 0), IFeatureWorkspace).OpenTable("Hydrocarbon_Storage_Units")

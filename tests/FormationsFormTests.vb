@@ -27,6 +27,37 @@ Public Class FormationsFormTests
     End Sub
 
     <Fact>
+    Public Sub ChoosingACountry_WithANullAreaAndBasin_FillsTheLists()
+        Using d As New Desktop(Sub(map) File.AppendAllText(Path.Combine(map, "Hydrocarbon_Formations.csv"), "F7,Norway,Gassum Formation,," & vbLf))
+            Dim form As New frmFormations
+            form.Show()
+            form.cmboCountry.SelectedItem = "Norway"
+
+            Assert.Equal({"Utsira Formation", "Johansen Formation", "Gassum Formation"}, form.cmboFormationName.Items.Cast(Of String)())
+            Assert.Equal({"North Sea", ""}, form.cmboGeogArea.Items.Cast(Of String)())
+            Assert.Equal({"Viking Graben", "Horda Platform", ""}, form.cmboGeolBasin.Items.Cast(Of String)())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClearFormationFilters_ListsTheCountrysFormationsAgain()
+        Using d As New Desktop
+            Dim form As New frmFormations
+            form.Show()
+            form.cmboCountry.SelectedItem = "United Kingdom"
+            form.cmboGeogArea.SelectedItem = "East Irish Sea"
+            Assert.Equal({"Sherwood Sandstone, Lower"}, form.cmboFormationName.Items.Cast(Of String)())
+            form.btnClearFormation.PerformClick()
+            Assert.Equal({"Bunter Sandstone", "Sherwood Sandstone, Lower"}, form.cmboFormationName.Items.Cast(Of String)())
+            Assert.True(form.cmboGeogArea.Enabled And form.cmboGeolBasin.Enabled)
+
+            form.cmboGeolBasin.SelectedItem = "Southern Permian Basin"
+            form.btnClearFormation.PerformClick()
+            Assert.Equal({"Bunter Sandstone", "Sherwood Sandstone, Lower"}, form.cmboFormationName.Items.Cast(Of String)())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FilterAndView_SelectsTheFormationsOfTheFilteredRows()
         Using d As New Desktop
             Dim refreshed As Integer = 0
@@ -39,6 +70,23 @@ Public Class FormationsFormTests
 
             Assert.Equal({"F1"}, SelectedIDs(d))
             Assert.Equal(1, refreshed)
+            Assert.Empty(d.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMapWithoutTheFormationsTableOrLayer_OpensTheFormAndFiltersWithoutFailing()
+        Using d As New Desktop(Sub(map) File.Delete(Path.Combine(map, "Hydrocarbon_Formations.csv")))
+            Dim form As New frmFormations
+            form.Show()
+            Assert.True(form.Visible)
+            Assert.Empty(form.cmboCountry.Items)
+        End Using
+        Using d As New Desktop(Sub(map) File.Delete(Path.Combine(map, "Formations2_March12.csv")))
+            Dim form As New frmFormations
+            form.Show()
+            form.cmboCountry.SelectedItem = "Norway"
+            form.btnFilterView.PerformClick()
             Assert.Empty(d.Messages)
         End Using
     End Sub

@@ -22,14 +22,18 @@ Public Class ArcMapApplication
         End Get
     End Property
 
-    ''' <summary>Opens the map of the folder's .csv files as the document's focus map.</summary>
+    ''' <summary>
+    ''' Opens the map of the folder's .csv files as the document's focus map; a layer or table
+    ''' whose file the folder lacks is not in the map.
+    ''' </summary>
     Public Sub OpenMap(ByVal folder As String)
         Dim workspace As IFeatureWorkspace = CType(New TextFileWorkspaceFactoryClass().OpenFromFile(folder, 0), IFeatureWorkspace)
+        Dim inFolder As Func(Of String, Boolean) = Function(name) IO.File.Exists(IO.Path.Combine(folder, name & ".csv"))
         Dim map As New Map
-        For Each layer In FeatureLayers
+        For Each layer In FeatureLayers.Where(Function(l) inFolder(l.FeatureClass))
             map.AddLayer(New FeatureLayer(layer.Name, CType(workspace.OpenTable(layer.FeatureClass), IFeatureClass)))
         Next
-        For Each table As String In Tables
+        For Each table As String In Tables.Where(inFolder)
             map.AddStandaloneTable(New StandaloneTable(table, workspace.OpenTable(table)))
         Next
         m_document = New MxDocument(map)

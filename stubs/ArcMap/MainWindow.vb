@@ -35,7 +35,7 @@ Public Class MainWindow
             Dim features As ICursor = layer.FeatureClass.Search(Nothing, False)
             Dim feature As IRow = features.NextRow()
             Do While feature IsNot Nothing
-                view.Items.Add(New ListViewItem({CStr(feature.Value(fields.FindField("ID"))), CStr(feature.Value(fields.FindField("NAME")))}) With {.Tag = feature})
+                view.Items.Add(New ListViewItem({CStr(feature.Value(fields.FindField("ID"))), feature.Value(fields.FindField("NAME")).ToString()}) With {.Tag = feature})
                 feature = features.NextRow()
             Loop
             AddHandler view.SelectedIndexChanged, AddressOf View_SelectedIndexChanged

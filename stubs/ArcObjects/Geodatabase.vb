@@ -156,9 +156,10 @@ Namespace ESRI.ArcGIS.Geodatabase
             End Get
         End Property
 
+        ''' <summary>An empty value is null, as a text file workspace reads it.</summary>
         Public ReadOnly Property Value(ByVal index As Integer) As Object Implements IRow.Value
             Get
-                Return Values(index)
+                Return If(Values(index) = "", DBNull.Value, CObj(Values(index)))
             End Get
         End Property
     End Class

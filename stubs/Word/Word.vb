@@ -1,5 +1,6 @@
 ' Stand-in for Microsoft Word's automation library (Word can't be had here): it opens a document
 ' file and, once made visible, shows each open document as a window titled with its file name.
+' Each ApplicationClass stands for a Word instance, running until it quits.
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -20,6 +21,7 @@ Namespace Microsoft.Office.Interop.Word
         ReadOnly Property Documents As Documents
         Property WindowState As WdWindowState
         Property Visible As Boolean
+        Sub Quit()
     End Interface
 
     Public Class DocumentClass
@@ -31,8 +33,18 @@ Namespace Microsoft.Office.Interop.Word
     Public Class ApplicationClass
         Implements Application, Documents
 
+        ''' <summary>The Word instances started and not yet quit, as the system lists its processes.</summary>
+        Public Shared ReadOnly Running As New List(Of ApplicationClass)
         Private ReadOnly m_documents As New List(Of DocumentClass)
         Private m_visible As Boolean
+
+        Public Sub New()
+            Running.Add(Me)
+        End Sub
+
+        Public Sub Quit() Implements Application.Quit
+            Running.Remove(Me)
+        End Sub
 
         Public ReadOnly Property Documents As Documents Implements Application.Documents
             Get
