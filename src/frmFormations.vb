@@ -220,6 +220,7 @@ Public Class frmFormations
         ' catches no country chosen.
         If Country = "" Then
             MsgBox("You have not chosen any options, please choose from the options on the form before clicking this button")
+            Exit Sub
         End If
         If Not Country = "" Then
             ' Precedence is formation, then area, then basin, then country alone. The UI normally
@@ -327,6 +328,7 @@ Public Class frmFormations
             GeolBasin = cmboGeolBasin.SelectedItem
             If Country = "" Then
                 MsgBox("You have not chosen any options, please choose from the options on the form before clicking this button")
+                Exit Sub
             End If
             If Not Country = "" Then
                 If Not FormName = "" Then

@@ -118,6 +118,9 @@ Public Class FormationsFormTests
             Assert.StartsWith("You have not chosen any options", d.Messages.Single())
             form.btnExportFormation.PerformClick()
             Assert.StartsWith("You have not chosen any options", d.Messages(1))
+            Assert.Equal(2, d.Messages.Count)
+            Assert.Empty(SelectedIDs(d))
+            Assert.Empty(Directory.GetFiles(d.Folder, "*.csv"))
         End Using
     End Sub
 
