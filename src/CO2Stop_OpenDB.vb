@@ -22,8 +22,8 @@ Public Class CO2Stop_OpenDB
             Dim AccessDBPath As String = ""
             ' The path comes from the add-in's folder, where the database is installed beside
             ' the DLL. If the file is absent there, Start throws and the catch shows the error.
-            Dim database As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-            AccessDBPath = String.Concat(database, "\CO2Stop_DataInterrogationSystem.mdb")
+            Dim addInFolder As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+            AccessDBPath = String.Concat(addInFolder, "\CO2Stop_DataInterrogationSystem.mdb")
             MsgBox(AccessDBPath)
             ' Disposing the Process object releases only its handle, and the started program
             ' keeps running.

@@ -110,7 +110,7 @@ Public Class frmExport
         Dim aTable As ITable = Nothing
         Dim ids As String
         Dim assesstype As String
-        Dim iCnt As Integer
+        Dim fldIndex As Integer
         Dim fCursor As IFeatureCursor
         Dim ICur As ICursor = Nothing
 
@@ -132,7 +132,7 @@ Public Class frmExport
             Dim fFeat As IFeature = fCursor.NextFeature
             ' The ID field index is read from the first feature and reused for every feature in
             ' the cursor.
-            iCnt = fFeat.Fields.FindField("ID")
+            fldIndex = fFeat.Fields.FindField("ID")
             'loop table names
 
             Dim tCol As IStandaloneTableCollection = CType(pMxDoc.FocusMap, IStandaloneTableCollection)
@@ -152,7 +152,7 @@ Public Class frmExport
             Dim tsel As ITableSelection = CType(pTable, ITableSelection)
             While Not fFeat Is Nothing
 
-                ids = fFeat.Value(iCnt)
+                ids = fFeat.Value(fldIndex)
                 ' Doubling single quotes keeps an ID such as O'Neil inside the SQL string literal
                 ' as O''Neil.
                 qFilter.WhereClause = ("TRAP_ID = '" & Replace(ids, "'", "''") & "'")
@@ -167,9 +167,9 @@ Public Class frmExport
 
                 ' An ID may have an aquifer row and a hydrocarbon row, or no row yet.
                 Do While Not xRow Is Nothing
-                    Dim tInt As Integer = xRow.Fields.FindField("ASSESS_UNIT_TYPE")
+                    Dim fldIndexType As Integer = xRow.Fields.FindField("ASSESS_UNIT_TYPE")
 
-                    assesstype = xRow.Value(tInt)
+                    assesstype = xRow.Value(fldIndexType)
                     If assesstype = "Aquifer Daughter Unit" Then
                         bAquifer = True
                         ' Once both daughter types are found, the remaining features cannot enable
@@ -228,7 +228,7 @@ Public Class frmExport
             Dim typecast As String
             Dim qFilter As IQueryFilter
             Dim keycast As String
-            Dim iCnt As Integer
+            Dim fldIndex As Integer
             Dim pTable As IStandaloneTable
             Dim aTable As ITable
             Dim idvalue As String
@@ -343,7 +343,7 @@ Public Class frmExport
                 fCursor = Nothing
                 ddFeatSel.Search(Nothing, False, fCursor)
 
-                iCnt = pLayer.FeatureClass.Fields.FindField("ID")
+                fldIndex = pLayer.FeatureClass.Fields.FindField("ID")
 
                 'loop selection set
 
@@ -360,7 +360,7 @@ Public Class frmExport
 
                 While Not row Is Nothing
 
-                    idvalue = row.Value(iCnt)
+                    idvalue = row.Value(fldIndex)
 
                     If exportList.Item(i) = "Aquifer Daughter Units" Then
                         ' The type condition splits Hydrocarbon_Traps rows that share a TRAP_ID
@@ -393,12 +393,12 @@ Public Class frmExport
 
                 ' The export reads from the display table's dataset and is limited to the rows in
                 ' tableval.
-                Dim ddsetID As IDataset = CType(aTable, IDataset)
-                Dim TableIInThing As ITableName = CType(ddsetID.FullName, ITableName)
-                Dim IOut As IDatasetName = CType(TableIInThing, IDatasetName)
+                Dim pDataset As IDataset = CType(aTable, IDataset)
+                Dim pInTable As ITableName = CType(pDataset.FullName, ITableName)
+                Dim pInDataset As IDatasetName = CType(pInTable, IDatasetName)
 
-                Dim ItableNameOutCome As ITableName = New TableName()
-                Dim outCls As IDatasetName = CType(ItableNameOutCome, IDatasetName)
+                Dim pOutTable As ITableName = New TableName()
+                Dim pOutDataset As IDatasetName = CType(pOutTable, IDatasetName)
                 Dim outName As String = ""
                 ' For example, an aquifer export is named
                 ' CO2Stop_Aquifer_DaughterUnits_<stamp>.csv, and a storage unit export is named
@@ -410,7 +410,7 @@ Public Class frmExport
                 Else
                     outName = "CO2Stop_" & exportlayer & "_" & datestr & ".csv"
                 End If
-                outCls.Name = outName
+                pOutDataset.Name = outName
 
                 'save workspace
                 Dim pWorkspaceName As IWorkspaceName = New WorkspaceName()
@@ -432,13 +432,13 @@ Public Class frmExport
                 pWorkspaceName.WorkspaceFactoryProgID = "esriDataSourcesOleDB.TextFileWorkspaceFactory.1"
 
 
-                outCls.WorkspaceName = pWorkspaceName
+                pOutDataset.WorkspaceName = pWorkspaceName
 
                 workspaceF = New ESRI.ArcGIS.DataSourcesOleDB.TextFileWorkspaceFactoryClass
                 FWorkspace = workspaceF.OpenFromFile(pWorkspaceName.PathName, 0)
 
                 Dim export As IExportOperation = New ESRI.ArcGIS.GeoDatabaseUI.ExportOperationClass()
-                export.ExportTable(IOut, Nothing, tableval, outCls, 0)
+                export.ExportTable(pInDataset, Nothing, tableval, pOutDataset, 0)
 
                 'msgbox
                 If exportList.Item(i) = "Formations" Then

@@ -250,8 +250,8 @@ Public Class frmFormations
         End If
 
         Do While Not pRow Is Nothing And Not pFeatSel Is Nothing
-            Dim pFormName As String = pRow.Value(fldIndex)
-            pQFilter1.WhereClause = "ID = '" & Replace(pFormName, "'", "''") & "'"
+            Dim FormationID As String = pRow.Value(fldIndex)
+            pQFilter1.WhereClause = "ID = '" & Replace(FormationID, "'", "''") & "'"
             ' The first match replaces the selection and later matches add to it, so the result is
             ' the union of all matching formations. With no matching rows the selection stays
             ' empty after the Clear above.
