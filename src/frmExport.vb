@@ -48,7 +48,6 @@ Public Class frmExport
 
         Dim pMxDoc As ESRI.ArcGIS.ArcMapUI.IMxDocument = CType(My.ArcMap.Application.Document, ESRI.ArcGIS.ArcMapUI.IMxDocument)
         Dim m_map As Map = CType(pMxDoc.FocusMap, Map)
-        Dim pLayerClass As ILayer = Nothing
         Dim pLayer As IFeatureLayer
         Dim pLayerUID As New UIDClass
         Dim sourceWorkspacePathName As String = ""
@@ -74,8 +73,7 @@ Public Class frmExport
 
             If pFeatSelect.SelectionSet.Count > 0 Then
                 'set layer
-                pLayerClass = pFeatSelect
-                featlayer = CType(pLayerClass, IFeatureLayer)
+                featlayer = CType(pFeatSelect, IFeatureLayer)
                 featclass = featlayer.FeatureClass
                 lyrDataset = CType(featclass, IDataset)
                 sourceWorkspacePathName = lyrDataset.Workspace.PathName
@@ -225,7 +223,6 @@ Public Class frmExport
 
             Dim exportlayer As String
             Dim exportname As String
-            Dim typecast As String
             Dim qFilter As IQueryFilter
             Dim keycast As String
             Dim fldIndex As Integer
@@ -248,14 +245,12 @@ Public Class frmExport
             If chkAquifDaughterUnits.Checked = True Then
                 bDAUs = True
                 exportList.Add("Aquifer Daughter Units")
-                typecast = "Aquifer"
             End If
             ' Both daughter boxes may be checked. Each adds its own entry, so each produces its
             ' own file.
             If chkHCDaughterUnits.Checked = True Then
                 bDAUs = True
                 exportList.Add("HC Daughter Units")
-                typecast = "HC Field"
             End If
 
 
@@ -283,7 +278,7 @@ Public Class frmExport
 
             ' Entries run in check-box order: formations, storage units, aquifer daughters, then
             ' hydrocarbon daughters.
-            For i = 0 To exportList.ToArray().Length - 1
+            For i = 0 To exportList.Count - 1
 
                 If exportList.Item(i) = "Formations" Then
                     exportlayer = "Formations"
@@ -319,7 +314,6 @@ Public Class frmExport
                 pLayer = pEnumLayer.Next
                 While Not pLayer Is Nothing
                     If pLayer.Name = exportlayer Then
-                        pLayer = pLayer
                         Exit While
                     End If
                     pLayer = pEnumLayer.Next

@@ -30,7 +30,6 @@ Public Class frmFormations
 
         'Populate the combo box with countries 
         Dim pFields2 As IFields2 = Nothing
-        Dim pField As IField = Nothing
         Dim fldIndex As Integer
         Dim cursor As ICursor
         Dim pRow As IRow
@@ -205,7 +204,6 @@ Public Class frmFormations
             ' Only a layer named exactly "Formations" is used. If none matches, FormationLayer is
             ' Nothing once the loop ends.
             If FormationLayer.Name = "Formations" Then
-                FormationLayer = FormationLayer
                 Exit Do
             End If
             FormationLayer = layers.Next
@@ -358,7 +356,6 @@ Public Class frmFormations
             ' except for two exports within the same second.
             strDate = MyDate.ToString("yyyyMMddHHmmss")
 
-            Dim strTableName As String = "CO2Stop_Formations" & strDate
             FileName = "CO2Stop_Formations" & strDate & ".csv"
 
             pOutDataset.Name = FileName
